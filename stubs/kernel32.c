@@ -1,0 +1,146 @@
+/* Stand-in for the INI calls of the Windows kernel32 library that Options.vb declares, built
+ * as libkernel32.so beside the exe. GLib's GKeyFile reads and writes the file. */
+#include <glib.h>
+#include <stdlib.h>
+#include <string.h>
+
+/* The program joins its folder and the file name with a backslash. A file that is missing or
+ * cannot be read gives an empty key file. */
+static GKeyFile *load(const char *file, char **path)
+{
+    GKeyFile *kf = g_key_file_new();
+    *path = g_strdelimit(g_strdup(file), "\\", '/');
+    g_key_file_load_from_file(kf, *path, G_KEY_FILE_KEEP_COMMENTS, NULL);
+    return kf;
+}
+
+/* Writes the whole file, creating it on the first write; nonzero on success. */
+static int save(GKeyFile *kf, char *path)
+{
+    int ok = g_key_file_save_to_file(kf, path, NULL);
+    g_key_file_free(kf);
+    g_free(path);
+    return ok;
+}
+
+/* Copies at most size - 1 characters and a NUL; returns the number copied. */
+static unsigned copy(char *buf, unsigned size, const char *text)
+{
+    size_t len = strlen(text);
+    if (size == 0) return 0;
+    if (len >= size) len = size - 1;
+    memcpy(buf, text, len);
+    buf[len] = 0;
+    return len;
+}
+
+/* Copies the entries, each ending in NUL, and one more NUL after the last; returns the number
+ * copied without that last NUL. A list cut at the buffer size ends in two NULs and gives
+ * size - 2. */
+static unsigned copy_list(char *buf, unsigned size, GPtrArray *items)
+{
+    GString *list = g_string_new(NULL);
+    unsigned len;
+    for (guint i = 0; i < items->len; i++)
+        g_string_append_len(list, items->pdata[i], strlen(items->pdata[i]) + 1);
+    if (size < 2) {
+        len = 0;
+        if (size) buf[0] = 0;
+    } else if (list->len + 1 > size) {
+        len = size - 2;
+        memcpy(buf, list->str, len);
+        buf[len] = buf[len + 1] = 0;
+    } else {
+        len = list->len;
+        memcpy(buf, list->str, len);
+        buf[len] = 0;
+        if (len == 0) buf[1] = 0;
+    }
+    g_string_free(list, TRUE);
+    g_ptr_array_free(items, TRUE);
+    return len;
+}
+
+unsigned GetPrivateProfileStringA(const char *section, const char *key, const char *def,
+                                  char *buf, unsigned size, const char *file)
+{
+    char *path;
+    GKeyFile *kf = load(file, &path);
+    char *value = g_key_file_get_value(kf, section, key, NULL);
+    unsigned len = copy(buf, size, value ? value : def ? def : "");
+    g_free(value);
+    g_key_file_free(kf);
+    g_free(path);
+    return len;
+}
+
+/* The leading digits of the value; the default for a missing key or an empty value. */
+int GetPrivateProfileIntA(const char *section, const char *key, int def, const char *file)
+{
+    char *path;
+    GKeyFile *kf = load(file, &path);
+    char *value = g_key_file_get_value(kf, section, key, NULL);
+    int result = value && *value ? (int)strtol(value, NULL, 10) : def;
+    g_free(value);
+    g_key_file_free(kf);
+    g_free(path);
+    return result;
+}
+
+int WritePrivateProfileStringA(const char *section, const char *key, const char *value,
+                               const char *file)
+{
+    char *path;
+    GKeyFile *kf = load(file, &path);
+    g_key_file_set_value(kf, section, key, value);
+    return save(kf, path);
+}
+
+unsigned GetPrivateProfileSectionNamesA(char *buf, unsigned size, const char *file)
+{
+    char *path;
+    GKeyFile *kf = load(file, &path);
+    GPtrArray *names = g_ptr_array_new_with_free_func(g_free);
+    gchar **groups = g_key_file_get_groups(kf, NULL);
+    for (gchar **g = groups; *g; g++)
+        g_ptr_array_add(names, g_strdup(*g));
+    g_strfreev(groups);
+    g_key_file_free(kf);
+    g_free(path);
+    return copy_list(buf, size, names);
+}
+
+/* The section's entries as key=value. */
+unsigned GetPrivateProfileSectionA(const char *section, char *buf, unsigned size, const char *file)
+{
+    char *path;
+    GKeyFile *kf = load(file, &path);
+    GPtrArray *entries = g_ptr_array_new_with_free_func(g_free);
+    gchar **keys = g_key_file_get_keys(kf, section, NULL, NULL);
+    for (gchar **k = keys; k && *k; k++) {
+        char *value = g_key_file_get_value(kf, section, *k, NULL);
+        g_ptr_array_add(entries, g_strconcat(*k, "=", value, NULL));
+        g_free(value);
+    }
+    g_strfreev(keys);
+    g_key_file_free(kf);
+    g_free(path);
+    return copy_list(buf, size, entries);
+}
+
+/* Replaces the whole section with the key=value entries of text, each ending in NUL, the last
+ * followed by a second NUL. */
+int WritePrivateProfileSectionA(const char *section, const char *text, const char *file)
+{
+    char *path;
+    GKeyFile *kf = load(file, &path);
+    g_key_file_remove_group(kf, section, NULL);
+    for (const char *entry = text; *entry; entry += strlen(entry) + 1) {
+        const char *eq = strchr(entry, '=');
+        if (!eq) continue;
+        char *key = g_strndup(entry, eq - entry);
+        g_key_file_set_value(kf, section, g_strstrip(key), eq + 1);
+        g_free(key);
+    }
+    return save(kf, path);
+}

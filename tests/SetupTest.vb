@@ -1,0 +1,61 @@
+Imports System.Runtime.InteropServices
+Imports MultimonCursorLock
+
+''' <summary>
+''' Starts and ends each test without the cursorlock.ini that Options keeps beside the program.
+''' The test host runs from the SDK's folder; its first argument is pointed at this folder, where
+''' the stand-ins are, so that Application.StartupPath is the program's folder as in a real start.
+''' </summary>
+Public MustInherit Class SetupTest
+    Implements IDisposable
+
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
+
+    Shared Sub New()
+        mono_runtime_set_main_args(1, {IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "testhost.exe")})
+    End Sub
+
+    Protected ReadOnly IniPath As String = IO.Path.Combine(Application.StartupPath, "cursorlock.ini")
+    Private ReadOnly Shown As New List(Of Form)
+
+    Protected Sub New()
+        IO.File.Delete(IniPath)
+    End Sub
+
+    ''' <summary>
+    ''' The setup window as the program starts it. It is hidden, never closed, at the end: closing
+    ''' runs End, which would end the test host.
+    ''' </summary>
+    Protected Function ShowSetup() As frmSetup
+        Dim Setup As New frmSetup
+        Setup.Show()
+        Shown.Add(Setup)
+        Return Setup
+    End Function
+
+    ''' <summary>
+    ''' Runs action, accepting each message box and file dialog it opens as Enter would, and
+    ''' returns their captions.
+    ''' </summary>
+    Protected Function Accepting(ByVal action As Action) As List(Of String)
+        Dim Captions As New List(Of String)
+        Dim Ticker As New Timer With {.Interval = 100}
+        AddHandler Ticker.Tick, Sub()
+                                    For Each Dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                                        Captions.Add(Dialog.Text)
+                                        CType(Dialog.AcceptButton, Button).PerformClick()
+                                    Next
+                                End Sub
+        Ticker.Start()
+        action()
+        Ticker.Dispose()
+        Return Captions
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Shown.ForEach(Sub(f) f.Hide())
+        IO.File.Delete(IniPath)
+    End Sub
+End Class
