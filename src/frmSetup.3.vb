@@ -412,7 +412,7 @@ Partial Public Class frmSetup
                 ' C:\Tool\logs\a.txt becomes logs\a.txt. Setting Text raises TextChanged
                 ' again, which then checks the relative form.
                 If Path.GetDirectoryName(NewText).StartsWith(Application.StartupPath) Then
-                    txtLog.Text = NewText.Replace(Application.StartupPath & "\", "")
+                    txtLog.Text = NewText.Replace(Application.StartupPath & Path.DirectorySeparatorChar, "")
                 Else
                     If Len(Path.GetFileName(NewText)) = 0 Then
                         txtLog.BackColor = Color.Pink

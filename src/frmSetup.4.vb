@@ -549,12 +549,6 @@ Partial Public Class frmSetup
 
     End Sub
 
-    Private Sub chkHotkeysOff_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) _
-     Handles chkHotkeysOff.CheckedChanged
-        BuildShortcutText()
-
-    End Sub
-
     Private Sub cmbLockRegion_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) _
      Handles cmbLockRegion.SelectedIndexChanged
 

@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Runtime.InteropServices
 Imports MultimonCursorLock
 
@@ -37,21 +38,42 @@ Public MustInherit Class SetupTest
 
     ''' <summary>
     ''' Runs action, accepting each message box and file dialog it opens as Enter would, and
-    ''' returns their captions.
+    ''' returns the message boxes' texts and the file dialogs' titles.
     ''' </summary>
     Protected Function Accepting(ByVal action As Action) As List(Of String)
-        Dim Captions As New List(Of String)
+        Dim Seen As New List(Of String)
         Dim Ticker As New Timer With {.Interval = 100}
         AddHandler Ticker.Tick, Sub()
                                     For Each Dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
-                                        Captions.Add(Dialog.Text)
+                                        Dim Message = Dialog.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                        Seen.Add(If(Message Is Nothing, Dialog.Text, CStr(Message.GetValue(Dialog))))
                                         CType(Dialog.AcceptButton, Button).PerformClick()
                                     Next
                                 End Sub
         Ticker.Start()
         action()
         Ticker.Dispose()
-        Return Captions
+        Return Seen
+    End Function
+
+    ''' <summary>Calls a control's protected On... method, as a mouse event would.</summary>
+    Protected Shared Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {e})
+    End Sub
+
+    ''' <summary>Hands a box the keyboard message that a key press would.</summary>
+    Protected Shared Sub Send(ByVal box As TextBox, ByVal msg As Integer, ByVal key As Keys)
+        GetType(TextBox).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {Message.Create(box.Handle, msg, New IntPtr(key), IntPtr.Zero)})
+    End Sub
+
+    ''' <summary>Lets the window handle its messages until condition holds, for at most ten seconds.</summary>
+    Protected Shared Function WaitFor(ByVal condition As Func(Of Boolean)) As Boolean
+        Dim Deadline = Now.AddSeconds(10)
+        Do Until condition() OrElse Now > Deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return condition()
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
