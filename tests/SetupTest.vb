@@ -19,6 +19,8 @@ Public MustInherit Class SetupTest
     End Sub
 
     Protected ReadOnly IniPath As String = IO.Path.Combine(Application.StartupPath, "cursorlock.ini")
+    ''' <summary>A new, empty folder for the files a test makes.</summary>
+    Protected ReadOnly Folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString)).FullName
     Private ReadOnly Shown As New List(Of Form)
 
     Protected Sub New()
@@ -79,5 +81,6 @@ Public MustInherit Class SetupTest
     Public Sub Dispose() Implements IDisposable.Dispose
         Shown.ForEach(Sub(f) f.Hide())
         IO.File.Delete(IniPath)
+        IO.Directory.Delete(Folder, True)
     End Sub
 End Class
