@@ -28,12 +28,12 @@ Public MustInherit Class SetupTest
     End Sub
 
     ''' <summary>
-    ''' The setup window as the program starts it. It is hidden, never closed, at the end: closing
-    ''' runs End, which would end the test host.
+    ''' The setup window as the program starts it, with no warning shown. It is hidden, never
+    ''' closed, at the end: closing runs End, which would end the test host.
     ''' </summary>
     Protected Function ShowSetup() As frmSetup
         Dim Setup As New frmSetup
-        Setup.Show()
+        Assert.Empty(Accepting(AddressOf Setup.Show))
         Shown.Add(Setup)
         Return Setup
     End Function
