@@ -61,29 +61,32 @@ static unsigned copy_list(char *buf, unsigned size, GPtrArray *items)
     return len;
 }
 
-unsigned GetPrivateProfileStringA(const char *section, const char *key, const char *def,
-                                  char *buf, unsigned size, const char *file)
+/* The stored value, or NULL where the file, the section or the key is missing. */
+static char *lookup(const char *section, const char *key, const char *file)
 {
     char *path;
     GKeyFile *kf = load(file, &path);
     char *value = g_key_file_get_value(kf, section, key, NULL);
-    unsigned len = copy(buf, size, value ? value : def ? def : "");
-    g_free(value);
     g_key_file_free(kf);
     g_free(path);
+    return value;
+}
+
+unsigned GetPrivateProfileStringA(const char *section, const char *key, const char *def,
+                                  char *buf, unsigned size, const char *file)
+{
+    char *value = lookup(section, key, file);
+    unsigned len = copy(buf, size, value ? value : def ? def : "");
+    g_free(value);
     return len;
 }
 
 /* The leading digits of the value; the default for a missing key or an empty value. */
 int GetPrivateProfileIntA(const char *section, const char *key, int def, const char *file)
 {
-    char *path;
-    GKeyFile *kf = load(file, &path);
-    char *value = g_key_file_get_value(kf, section, key, NULL);
+    char *value = lookup(section, key, file);
     int result = value && *value ? (int)strtol(value, NULL, 10) : def;
     g_free(value);
-    g_key_file_free(kf);
-    g_free(path);
     return result;
 }
 
