@@ -5,12 +5,14 @@
 #include <string.h>
 
 /* The program joins its folder and the file name with a backslash. A file that is missing or
- * cannot be read gives an empty key file. */
+ * cannot be read gives an empty key file. The path is handed back for a write, else freed. */
 static GKeyFile *load(const char *file, char **path)
 {
     GKeyFile *kf = g_key_file_new();
-    *path = g_strdelimit(g_strdup(file), "\\", '/');
-    g_key_file_load_from_file(kf, *path, G_KEY_FILE_KEEP_COMMENTS, NULL);
+    char *unix_path = g_strdelimit(g_strdup(file), "\\", '/');
+    g_key_file_load_from_file(kf, unix_path, G_KEY_FILE_KEEP_COMMENTS, NULL);
+    if (path) *path = unix_path;
+    else g_free(unix_path);
     return kf;
 }
 
@@ -37,12 +39,12 @@ static unsigned copy(char *buf, unsigned size, const char *text)
 /* Copies the entries, each ending in NUL, and one more NUL after the last; returns the number
  * copied without that last NUL. A list cut at the buffer size ends in two NULs and gives
  * size - 2. */
-static unsigned copy_list(char *buf, unsigned size, GPtrArray *items)
+static unsigned copy_list(char *buf, unsigned size, gchar **items)
 {
     GString *list = g_string_new(NULL);
     unsigned len;
-    for (guint i = 0; i < items->len; i++)
-        g_string_append_len(list, items->pdata[i], strlen(items->pdata[i]) + 1);
+    for (gchar **item = items; *item; item++)
+        g_string_append_len(list, *item, strlen(*item) + 1);
     if (size < 2) {
         len = 0;
         if (size) buf[0] = 0;
@@ -57,18 +59,16 @@ static unsigned copy_list(char *buf, unsigned size, GPtrArray *items)
         if (len == 0) buf[1] = 0;
     }
     g_string_free(list, TRUE);
-    g_ptr_array_free(items, TRUE);
+    g_strfreev(items);
     return len;
 }
 
 /* The stored value, or NULL where the file, the section or the key is missing. */
 static char *lookup(const char *section, const char *key, const char *file)
 {
-    char *path;
-    GKeyFile *kf = load(file, &path);
+    GKeyFile *kf = load(file, NULL);
     char *value = g_key_file_get_value(kf, section, key, NULL);
     g_key_file_free(kf);
-    g_free(path);
     return value;
 }
 
@@ -101,33 +101,26 @@ int WritePrivateProfileStringA(const char *section, const char *key, const char 
 
 unsigned GetPrivateProfileSectionNamesA(char *buf, unsigned size, const char *file)
 {
-    char *path;
-    GKeyFile *kf = load(file, &path);
-    GPtrArray *names = g_ptr_array_new_with_free_func(g_free);
-    gchar **groups = g_key_file_get_groups(kf, NULL);
-    for (gchar **g = groups; *g; g++)
-        g_ptr_array_add(names, g_strdup(*g));
-    g_strfreev(groups);
+    GKeyFile *kf = load(file, NULL);
+    gchar **names = g_key_file_get_groups(kf, NULL);
     g_key_file_free(kf);
-    g_free(path);
     return copy_list(buf, size, names);
 }
 
 /* The section's entries as key=value. */
 unsigned GetPrivateProfileSectionA(const char *section, char *buf, unsigned size, const char *file)
 {
-    char *path;
-    GKeyFile *kf = load(file, &path);
-    GPtrArray *entries = g_ptr_array_new_with_free_func(g_free);
-    gchar **keys = g_key_file_get_keys(kf, section, NULL, NULL);
-    for (gchar **k = keys; k && *k; k++) {
-        char *value = g_key_file_get_value(kf, section, *k, NULL);
-        g_ptr_array_add(entries, g_strconcat(*k, "=", value, NULL));
+    GKeyFile *kf = load(file, NULL);
+    gsize count = 0;
+    gchar **keys = g_key_file_get_keys(kf, section, &count, NULL);
+    gchar **entries = g_new0(gchar *, count + 1);
+    for (gsize i = 0; i < count; i++) {
+        char *value = g_key_file_get_value(kf, section, keys[i], NULL);
+        entries[i] = g_strconcat(keys[i], "=", value, NULL);
         g_free(value);
     }
     g_strfreev(keys);
     g_key_file_free(kf);
-    g_free(path);
     return copy_list(buf, size, entries);
 }
 
