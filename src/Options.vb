@@ -100,7 +100,7 @@ Module Options
     End Function
     <DebuggerStepThrough()>
     Public Function ReadCfgFloat(ByRef strSection As String, _
-                       ByRef strKey As String, Optional ByRef DefaultVal As Double = 0, Optional ByRef Min As Double = 0, Optional ByRef Max As Double = 0) As Double
+                       ByRef strKey As String, Optional ByRef DefaultVal As Double = 0, Optional ByRef Min As Double = Double.MinValue, Optional ByRef Max As Double = Double.MaxValue) As Double
         Dim intRtn As Int32
         Dim strBuffer As String
         Dim ProfLen As Int32
@@ -110,18 +110,17 @@ Module Options
         'Search for ini file in the same folder that the *.exe file
         '(using relative path)
         Dim IniFileName As String = Application.StartupPath & "\" & FName
-        ' DefaultVal is turned into text here, so a missing key gives its text form, which Val
-        ' then parses back.
+        ' DefaultVal is turned into text here with Str, which like Val always uses ".", so a
+        ' missing key gives its text form, which Val then parses back.
         intRtn = GetPrivateProfileString(strSection, _
-              strKey, DefaultVal, strBuffer, ProfLen, IniFileName)
+              strKey, Str(DefaultVal), strBuffer, ProfLen, IniFileName)
         strBuffer = Trim(strBuffer)
         strBuffer = Replace(strBuffer, ControlChars.NullChar, "")
         ' Val reads only the leading number and always uses "." as the decimal point. For example
         ' "1.5x" gives 1.5 and "abc" gives 0.
         OutputVal = Val(strBuffer)
-        ' IsNothing is never true for a numeric argument, so both limits always apply. Callers
-        ' must pass a Max, because with the default Max of 0 every positive value falls back to
-        ' DefaultVal.
+        ' IsNothing is never true for a numeric argument, so both limits always apply. A limit
+        ' that is not passed is the type's own, which lets every value through.
         If OutputVal < Min And Not IsNothing(Min) Then OutputVal = DefaultVal
         If OutputVal > Max And Not IsNothing(Max) Then OutputVal = DefaultVal
         ReadCfgFloat = OutputVal
@@ -133,8 +132,8 @@ Module Options
     ''' <returns>key's integer value</returns>
     <DebuggerStepThrough()>
     Public Function ReadCfgInt(ByVal strSection As String,
-                          ByVal strKey As String, Optional ByRef DefaultVal As Int16 = 0, Optional ByRef Min As Int16 = 0, Optional ByRef Max As Int16 = 0) As Int16
-        Dim intOutput As Int16
+                          ByVal strKey As String, Optional ByRef DefaultVal As Int16 = 0, Optional ByRef Min As Int16 = Int16.MinValue, Optional ByRef Max As Int16 = Int16.MaxValue) As Int16
+        Dim intOutput As Int32
 
         'If the input value is an empty string then set a default integer value
         'as DefaultVal
@@ -148,7 +147,7 @@ Module Options
         ' DefaultVal.
         intOutput = GetPrivateProfileInt(strSection, _
                        strKey, DefaultVal, IniFileName)
-        ' The same limit rule as in ReadCfgFloat applies: pass Min and Max, or anything above 0
+        ' The same limit rule as in ReadCfgFloat applies, so a number too large for Int16 also
         ' becomes DefaultVal.
         If intOutput < Min And Not IsNothing(Min) Then intOutput = DefaultVal
         If intOutput > Max And Not IsNothing(Max) Then intOutput = DefaultVal
@@ -157,7 +156,7 @@ Module Options
 
     <DebuggerStepThrough()>
     Public Function ReadCfgLng(ByVal strSection As String,
-                               ByVal strKey As String, Optional ByRef DefaultVal As Int32 = 0, Optional ByRef Min As Int32 = 0, Optional ByRef Max As Int32 = 0) As Int32
+                               ByVal strKey As String, Optional ByRef DefaultVal As Int32 = 0, Optional ByRef Min As Int32 = Int32.MinValue, Optional ByRef Max As Int32 = Int32.MaxValue) As Int32
         Dim intOutput As Int32
         'If the input value is an empty string then set a default integer value
         'as DefaultVal
@@ -175,7 +174,7 @@ Module Options
     End Function
     <DebuggerStepThrough()>
     Public Function ReadCfgDbl(ByVal strSection As String,
-                               ByVal strKey As String, Optional ByRef DefaultVal As Double = 0, Optional ByRef Min As Double = 0, Optional ByRef Max As Double = 0) As Double
+                               ByVal strKey As String, Optional ByRef DefaultVal As Double = 0, Optional ByRef Min As Double = Double.MinValue, Optional ByRef Max As Double = Double.MaxValue) As Double
         Dim intOutput As Double
         'If the input value is an empty string then set a default integer value
         'as DefaultVal
@@ -185,8 +184,7 @@ Module Options
         '(using relative path)
         Dim IniFileName As String = Application.StartupPath & "\" & FName
 
-        intOutput = GetPrivateProfileInt(strSection, _
-                       strKey, DefaultVal, IniFileName)
+        intOutput = ReadCfgFloat(strSection, strKey, DefaultVal)
         If intOutput < Min And Not IsNothing(Min) Then intOutput = DefaultVal
         If intOutput > Max And Not IsNothing(Max) Then intOutput = DefaultVal
         ReadCfgDbl = intOutput
@@ -197,8 +195,11 @@ Module Options
         'Search for ini file in the same folder that the *.exe file
         '(using relative path)
         Dim IniFileName As String = Application.StartupPath & "\" & FName
-        ' A missing key yields 255, so callers cannot tell it apart from a stored 255.
-        Return GetPrivateProfileInt(strSection, strKey, 255, IniFileName)
+        ' A missing key yields 255, so callers cannot tell it apart from a stored 255. A number
+        ' that is no byte yields 255 too.
+        Dim intOutput As Int32 = GetPrivateProfileInt(strSection, strKey, 255, IniFileName)
+        If intOutput < 0 Or intOutput > 255 Then intOutput = 255
+        Return intOutput
     End Function
     <DebuggerStepThrough()>
     Public Function ReadCfgBool(ByRef strSection As String, _

@@ -160,7 +160,7 @@ Partial Public Class frmSetup
             End Try
 
             ' The tooltip is skipped only when both the text and the title are empty.
-            If ((HelpText Is Nothing) Or HelpText.Length = 0) And ((HelpTitleText Is Nothing) Or HelpTitleText.Length = 0) Then Exit Try
+            If ((HelpText Is Nothing) OrElse HelpText.Length = 0) And ((HelpTitleText Is Nothing) OrElse HelpTitleText.Length = 0) Then Exit Try
 
             Dim MouseP As Point = Control.MousePosition
             ' The offset places the tooltip below and to the right of the pointer.
@@ -406,12 +406,12 @@ Partial Public Class frmSetup
 
         Try
             ' A bare file name has no directory part and counts as valid, since the file lands
-            ' in the startup folder.
-            If Len(Path.GetDirectoryName(NewText)) Then
+            ' in the startup folder. So does an empty path, which has no directory either.
+            If Len(NewText) AndAlso Len(Path.GetDirectoryName(NewText)) Then
                 ' A log path under the startup folder is rewritten as relative, for example
                 ' C:\Tool\logs\a.txt becomes logs\a.txt. Setting Text raises TextChanged
-                ' again, which then checks the relative form.
-                If Path.GetDirectoryName(NewText).StartsWith(Application.StartupPath) Then
+                ' again, which then checks the relative form. C:\Tool2\a.txt is not under it.
+                If NewText.StartsWith(Application.StartupPath & Path.DirectorySeparatorChar) Then
                     txtLog.Text = NewText.Replace(Application.StartupPath & Path.DirectorySeparatorChar, "")
                 Else
                     If Len(Path.GetFileName(NewText)) = 0 Then
@@ -487,7 +487,7 @@ Partial Public Class frmSetup
         Dim NewText As String = Trim(txtDefLog.Text)
 
         Try
-            If Len(Path.GetDirectoryName(NewText)) Then
+            If Len(NewText) AndAlso Len(Path.GetDirectoryName(NewText)) Then
                 ' Unlike the shortcut log field, only a file sitting directly in the startup
                 ' folder is shortened. Subfolders keep their full path, and no validity flag
                 ' is kept.

@@ -573,7 +573,8 @@ Partial Public Class frmSetup
                 Case WM_CHAR
                     Exit Sub
 
-                Case WM_KEYDOWN
+                ' While Alt is held, keys arrive as WM_SYSKEYDOWN and WM_SYSKEYUP.
+                Case WM_KEYDOWN, WM_SYSKEYDOWN
 
                     Select Case m.WParam.ToInt32
 
@@ -601,17 +602,7 @@ Partial Public Class frmSetup
 
                     End Select
 
-                Case WM_SYSKEYDOWN
-
-                    Select Case m.WParam.ToInt32
-
-                        Case 18
-                            AltMod = True
-                            HotkeyLocked = False
-
-                    End Select
-
-                Case WM_KEYUP
+                Case WM_KEYUP, WM_SYSKEYUP
 
                     Select Case m.WParam.ToInt32
 
@@ -632,15 +623,6 @@ Partial Public Class frmSetup
                         Case 9, 13 ' Tab, return
                             keyText = KeysToString.KeycodeToKeyString(m.WParam.ToInt32)
                             HotkeyLocked = False
-
-                    End Select
-
-                Case WM_SYSKEYUP
-
-                    Select Case m.WParam.ToInt32
-
-                        Case 18 ' Alt
-                            AltMod = False
 
                     End Select
 

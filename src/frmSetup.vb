@@ -59,7 +59,7 @@ Partial Public Class frmSetup
     Private LockingAppPath As String = Application.StartupPath & "\CursorLock.exe"
     ' declarations
     Public Declare Function PostThreadMessage Lib "user32" Alias "PostThreadMessageA" (ByVal idThread As Integer, ByVal Msg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
-    Public Declare Function ClipCursor Lib "user32" Alias "ClipCursor" (ByVal lpRect As Long) As Long
+    Public Declare Function ClipCursor Lib "user32" Alias "ClipCursor" (ByVal lpRect As IntPtr) As Integer
     ''' <summary>
     ''' Unlike PostThreadMessage, this blocks until the target window has processed the message.
     ''' </summary>

@@ -7,7 +7,7 @@ int PostThreadMessageA(int thread, int msg, int wparam, int lparam)
     return 0;
 }
 
-long long ClipCursor(long long rect)
+int ClipCursor(void *rect)
 {
     return 1;
 }

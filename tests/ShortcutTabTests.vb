@@ -4,7 +4,7 @@ Imports MultimonCursorLock
 Public Class ShortcutTabTests
     Inherits SetupTest
 
-    Private Const WM_KEYDOWN = &H100, WM_KEYUP = &H101
+    Private Const WM_KEYDOWN = &H100, WM_KEYUP = &H101, WM_SYSKEYDOWN = &H104
     Private ReadOnly PaleGreen As Color = Color.FromArgb(228, 253, 227)
 
     <Fact>
@@ -182,6 +182,10 @@ Public Class ShortcutTabTests
         Send(Box, WM_KEYUP, Keys.ShiftKey)
         Assert.Equal("SHIFT + TAB", Box.Text)
         Assert.Equal({"4", "9", "SHIFT + TAB"}, {"Modifier", "Key", "Text"}.Select(Function(k) Options.ReadCfg("Hotkeys", "CycleLockMode" & k)))
+
+        Send(Box, WM_SYSKEYDOWN, Keys.Menu)
+        Send(Box, WM_SYSKEYDOWN, Keys.A)
+        Assert.Equal({"1", "65", "ALT + A"}, {"Modifier", "Key", "Text"}.Select(Function(k) Options.ReadCfg("Hotkeys", "CycleLockMode" & k)))
     End Sub
 
     <Fact>

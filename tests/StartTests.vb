@@ -49,9 +49,25 @@ Public Class StartTests
         Assert.Equal(1S, Read("3"))
         Assert.Equal(1S, Read("-1"))
         Assert.Equal(1S, Options.ReadCfgInt("Defaults", "Missing", 1, 0, 2))
+        Options.WriteCfg("Defaults", "PollRate", "350")
+        Assert.Equal(350S, Options.ReadCfgInt("Defaults", "PollRate", 200))
         Assert.True(Options.ReadCfgBool("Defaults", "Missing", True))
         Options.WriteCfg("Defaults", "Logging", "0")
         Assert.False(Options.ReadCfgBool("Defaults", "Logging", True))
+    End Sub
+
+    <Fact>
+    Public Sub FractionsReadWholeWithoutLimitsInAnyCulture()
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Options.WriteCfg("Defaults", "Ratio", "1.5")
+            Assert.Equal(1.5, Options.ReadCfgFloat("Defaults", "Ratio"))
+            Assert.Equal(1.5, Options.ReadCfgDbl("Defaults", "Ratio"))
+            Assert.Equal(2.5, Options.ReadCfgFloat("Defaults", "Missing", 2.5))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
     End Sub
 
     <Fact>
