@@ -180,10 +180,7 @@ Module Options
         'as DefaultVal
         If Len(DefaultVal) = 0 Then DefaultVal = 1
 
-        'Search for ini file in the same folder that the *.exe file
-        '(using relative path)
-        Dim IniFileName As String = Application.StartupPath & "\" & FName
-
+        ' ReadCfgFloat finds the ini file beside the exe.
         intOutput = ReadCfgFloat(strSection, strKey, DefaultVal)
         If intOutput < Min And Not IsNothing(Min) Then intOutput = DefaultVal
         If intOutput > Max And Not IsNothing(Max) Then intOutput = DefaultVal
