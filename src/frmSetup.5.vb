@@ -11,10 +11,10 @@ Partial Public Class frmSetup
 
 #End Region
 
-    Private a As System.Drawing.Color
-    Private b As System.Drawing.Color
-    Private c As System.Drawing.Color
-    Private d As System.Drawing.Color
+    Private OpenProgramBackColor As System.Drawing.Color
+    Private OpenProgramArgsBackColor As System.Drawing.Color
+    Private LockProgramBackColor As System.Drawing.Color
+    Private LogBackColor As System.Drawing.Color
 
 #End Region
 
@@ -153,51 +153,52 @@ Partial Public Class frmSetup
     End Sub
 
     ''' <summary>
-    ''' The colour in use when the box is disabled is kept in a and put back on enable. If the box
-    ''' is enabled without having been disabled first, a still holds the default Color value.
+    ''' The colour in use when the box is disabled is kept in OpenProgramBackColor and put back on
+    ''' enable. If the box is enabled without having been disabled first, it still holds the
+    ''' default Color value.
     ''' </summary>
     Private Sub txtOpenProgram_EnabledChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtOpenProgram.EnabledChanged
         If txtOpenProgram.Enabled = False Then
-            a = txtOpenProgram.BackColor
+            OpenProgramBackColor = txtOpenProgram.BackColor
             txtOpenProgram.BackColor = System.Drawing.SystemColors.Control
         Else
-            txtOpenProgram.BackColor = a
+            txtOpenProgram.BackColor = OpenProgramBackColor
         End If
     End Sub
 
     ''' <summary>
-    ''' Same pattern as txtOpenProgram, with b holding the saved colour.
+    ''' Same pattern as txtOpenProgram, with OpenProgramArgsBackColor holding the saved colour.
     ''' </summary>
     Private Sub txtOpenProgramArgs_EnabledChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtOpenProgramArgs.EnabledChanged
         If txtOpenProgramArgs.Enabled = False Then
-            b = txtOpenProgramArgs.BackColor
+            OpenProgramArgsBackColor = txtOpenProgramArgs.BackColor
             txtOpenProgramArgs.BackColor = System.Drawing.SystemColors.Control
         Else
-            txtOpenProgramArgs.BackColor = b
+            txtOpenProgramArgs.BackColor = OpenProgramArgsBackColor
         End If
     End Sub
 
     ''' <summary>
-    ''' Same pattern, with c holding the saved colour.
+    ''' Same pattern, with LockProgramBackColor holding the saved colour.
     ''' </summary>
     Private Sub txtLockProgram_EnabledChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtLockProgram.EnabledChanged
         If txtLockProgram.Enabled = False Then
-            c = txtLockProgram.BackColor
+            LockProgramBackColor = txtLockProgram.BackColor
             txtLockProgram.BackColor = System.Drawing.SystemColors.Control
         Else
-            txtLockProgram.BackColor = c
+            txtLockProgram.BackColor = LockProgramBackColor
         End If
     End Sub
 
     ''' <summary>
-    ''' Same pattern, with d holding the saved colour.
+    ''' Same pattern, with LogBackColor holding the saved colour.
     ''' </summary>
     Private Sub txtLog_EnabledChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtLog.EnabledChanged
         If txtLog.Enabled = False Then
-            d = txtLog.BackColor
+            LogBackColor = txtLog.BackColor
             txtLog.BackColor = System.Drawing.SystemColors.Control
         Else
-            txtLog.BackColor = d
+            txtLog.BackColor = LogBackColor
         End If
     End Sub
 
