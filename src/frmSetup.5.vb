@@ -7,10 +7,6 @@ Partial Public Class frmSetup
 
 #Region "Variables"
 
-#Region "Self-Test Variables"
-
-#End Region
-
     Private OpenProgramBackColor As System.Drawing.Color
     Private OpenProgramArgsBackColor As System.Drawing.Color
     Private LockProgramBackColor As System.Drawing.Color
@@ -234,11 +230,11 @@ Partial Public Class frmSetup
     ''' nothing.
     ''' </summary>
     Public Sub OpenIxdeToSite()
-        Dim SnakePage As New Process
-        SnakePage.StartInfo.UseShellExecute = True
-        SnakePage.StartInfo.FileName = "http://www.vendor.example"
+        Dim WebsitePage As New Process
+        WebsitePage.StartInfo.UseShellExecute = True
+        WebsitePage.StartInfo.FileName = "http://www.vendor.example"
         Try
-            SnakePage.Start()
+            WebsitePage.Start()
         Catch
 
         End Try
@@ -565,8 +561,6 @@ Partial Public Class frmSetup
             Dim strKeyDefs As String = ""
             Dim fsModifiers As Int16
             Dim keyText As String = ""
-
-            Static intCount As Integer = 0
 
             Select Case m.Msg
 
