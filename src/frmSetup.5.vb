@@ -75,7 +75,7 @@ Partial Public Class frmSetup
 
             ' Polling stops first, so QuerySelfTest cannot clear SelfTestLockProc or touch the
             ' checkbox while the shutdown below is still running.
-            SelfTestTimer.Change(-1, -1)
+            SelfTestTimer.Change(Threading.Timeout.Infinite, Threading.Timeout.Infinite)
 
             ' Message &H312 with wParam 4 is posted to every thread of the test process, so
             ' whichever thread runs a message loop gets it. The loop below then waits for the
@@ -144,7 +144,7 @@ Partial Public Class frmSetup
             SelfTestLockProc = Nothing
 
             SelfTestCheckInvoke()
-            SelfTestTimer.Change(-1, -1)
+            SelfTestTimer.Change(Threading.Timeout.Infinite, Threading.Timeout.Infinite)
         End If
     End Sub
 
@@ -573,19 +573,19 @@ Partial Public Class frmSetup
 
                     Select Case m.WParam.ToInt32
 
-                        Case 91, 92
+                        Case Keys.LWin, Keys.RWin
                             WinMod = True
                             HotkeyLocked = False
 
-                        Case 17
+                        Case Keys.ControlKey
                             CtrlMod = True
                             HotkeyLocked = False
 
-                        Case 16
+                        Case Keys.ShiftKey
                             ShiftMod = True
                             HotkeyLocked = False
 
-                        Case 18
+                        Case Keys.Menu ' Alt
                             AltMod = True
                             HotkeyLocked = False
 
@@ -601,21 +601,21 @@ Partial Public Class frmSetup
 
                     Select Case m.WParam.ToInt32
 
-                        Case 17 ' Ctrl 
+                        Case Keys.ControlKey
                             CtrlMod = False
 
-                        Case 16 ' Shift
+                        Case Keys.ShiftKey
                             ShiftMod = False
 
-                        Case 18 ' Alt
+                        Case Keys.Menu ' Alt
                             AltMod = False
 
-                        Case 91, 92 'Win
+                        Case Keys.LWin, Keys.RWin
                             WinMod = False
 
                         ' Tab and Return are taken on key-up. Tab's key-down never arrives (see
                         ' PreProcessMessage).
-                        Case 9, 13 ' Tab, return
+                        Case Keys.Tab, Keys.Return
                             keyText = KeysToString.KeycodeToKeyString(m.WParam.ToInt32)
                             HotkeyLocked = False
 
