@@ -35,14 +35,12 @@ Partial Public Class frmSetup
                 lblLVersion.Text &= "." & Ver(2).Trim
             End If
 
-            Dim ToolTipHandle As Object
+            Dim ToolTipHandle As IntPtr
             ' The tooltip's window handle is not public, so it is read through reflection. Any
             ' failure here or in the version reads above jumps to the empty Catch and skips
             ' the rest of this block.
             ToolTipHandle = GetType(System.Windows.Forms.ToolTip).InvokeMember("Handle", BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.GetProperty, Nothing, ToolTip, Nothing)
-            Dim TToolTipHandle As IntPtr
-            TToolTipHandle = ToolTipHandle
-            SendMessage(TToolTipHandle, &H418, 0, 250)
+            SendMessage(ToolTipHandle, &H418, 0, 250)
 
         Catch
         End Try
@@ -68,10 +66,8 @@ Partial Public Class frmSetup
 
     Public Sub SetupLocalization()
         Dim MyAssembly As [Assembly]
-        Dim Language As String
 
         MyAssembly = [Assembly].GetExecutingAssembly()
-        Language = Globalization.CultureInfo.CurrentCulture.ThreeLetterISOLanguageName.ToLower
 
         ' The English resource set is always loaded, whatever the current culture. SetHelp
         ' depends on ResMan being set here.
