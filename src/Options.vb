@@ -79,7 +79,6 @@ Module Options
     <DebuggerStepThrough()>
     Public Function ReadCfg(ByRef strSection As String, _
                        ByRef strKey As String, Optional ByRef DefaultVal As String = "") As String
-        Dim intRtn As Int32
         Dim strBuffer As String
         Dim ProfLen As Int32
         ProfLen = 255
@@ -88,7 +87,7 @@ Module Options
         '(using relative path)
         Dim IniFileName As String = Application.StartupPath & "\" & FName
         ' The value is read into a 255-character buffer, so at most 254 characters come back.
-        intRtn = GetPrivateProfileString(strSection, _
+        GetPrivateProfileString(strSection, _
               strKey, DefaultVal, strBuffer, ProfLen, IniFileName)
         ' The API leaves a NUL after the text and the rest of the buffer as spaces. Trim removes
         ' the spaces and Replace removes the NUL.
@@ -101,7 +100,6 @@ Module Options
     <DebuggerStepThrough()>
     Public Function ReadCfgFloat(ByRef strSection As String, _
                        ByRef strKey As String, Optional ByRef DefaultVal As Double = 0, Optional ByRef Min As Double = Double.MinValue, Optional ByRef Max As Double = Double.MaxValue) As Double
-        Dim intRtn As Int32
         Dim strBuffer As String
         Dim ProfLen As Int32
         Dim OutputVal As Double
@@ -112,7 +110,7 @@ Module Options
         Dim IniFileName As String = Application.StartupPath & "\" & FName
         ' DefaultVal is turned into text here with Str, which like Val always uses ".", so a
         ' missing key gives its text form, which Val then parses back.
-        intRtn = GetPrivateProfileString(strSection, _
+        GetPrivateProfileString(strSection, _
               strKey, Str(DefaultVal), strBuffer, ProfLen, IniFileName)
         strBuffer = Trim(strBuffer)
         strBuffer = Replace(strBuffer, ControlChars.NullChar, "")
@@ -175,16 +173,16 @@ Module Options
     <DebuggerStepThrough()>
     Public Function ReadCfgDbl(ByVal strSection As String,
                                ByVal strKey As String, Optional ByRef DefaultVal As Double = 0, Optional ByRef Min As Double = Double.MinValue, Optional ByRef Max As Double = Double.MaxValue) As Double
-        Dim intOutput As Double
+        Dim OutputVal As Double
         'If the input value is an empty string then set a default integer value
         'as DefaultVal
         If Len(DefaultVal) = 0 Then DefaultVal = 1
 
         ' ReadCfgFloat finds the ini file beside the exe.
-        intOutput = ReadCfgFloat(strSection, strKey, DefaultVal)
-        If intOutput < Min And Not IsNothing(Min) Then intOutput = DefaultVal
-        If intOutput > Max And Not IsNothing(Max) Then intOutput = DefaultVal
-        ReadCfgDbl = intOutput
+        OutputVal = ReadCfgFloat(strSection, strKey, DefaultVal)
+        If OutputVal < Min And Not IsNothing(Min) Then OutputVal = DefaultVal
+        If OutputVal > Max And Not IsNothing(Max) Then OutputVal = DefaultVal
+        ReadCfgDbl = OutputVal
     End Function
     <DebuggerStepThrough()>
     Public Function ReadCfgByte(ByRef strSection As String, _
@@ -215,12 +213,11 @@ Module Options
     <DebuggerStepThrough()>
     Public Sub WriteCfg(ByRef strSection As String, _
                            ByRef strKey As String, ByRef strValue As String)
-        Dim intOutput As Int16
         'Search for ini file in the same folder that the *.exe file
         '(using relative path)
         Dim IniFileName As String = Application.StartupPath & "\" & FName
         ' The return value is ignored, so a failed write goes unnoticed.
-        intOutput = WritePrivateProfileString(strSection, _
+        WritePrivateProfileString(strSection, _
                strKey, strValue, IniFileName)
     End Sub
 
@@ -230,7 +227,6 @@ Module Options
     ''' <returns>section content </returns>
     <DebuggerStepThrough()>
     Public Function ReadCfgSection(ByVal strSection As String) As String
-        Dim intRtnGetSection As Int32
         Dim strRtnGetSectionBuffer As String
         Dim intRtnGetSectionBufferSize As Int32
         Dim IniFileName As String
@@ -243,7 +239,7 @@ Module Options
         '(using relative path)
         IniFileName = Application.StartupPath & "\" & FName
 
-        intRtnGetSection = GetPrivateProfileSection(strSection, _
+        GetPrivateProfileSection(strSection, _
          strRtnGetSectionBuffer, intRtnGetSectionBufferSize, IniFileName)
         ' Trim removes only spaces, so the NUL separators stay and callers must split on
         ' ControlChars.NullChar.
@@ -257,14 +253,13 @@ Module Options
     <DebuggerStepThrough()>
     Public Sub WriteCfgSection(ByVal strSection As String,
                                ByVal strValue As String)
-        Dim intRtnWriteSection As Int32
         Dim IniFileName As String
         'Search for ini file in the same folder that the *.exe file
         '(using relative path)
         IniFileName = Application.StartupPath & "\" & FName
         ' strValue replaces the whole section. It must be key=value entries separated by NUL
         ' characters and end with a double NUL.
-        intRtnWriteSection = WritePrivateProfileSection(strSection, strValue,
+        WritePrivateProfileSection(strSection, strValue,
                                                         IniFileName)
     End Sub
 
