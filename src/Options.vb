@@ -1,6 +1,3 @@
-Imports System.Runtime.InteropServices
-Imports Microsoft.VisualBasic.FileIO
-Imports System.IO
 ''' <summary>
 ''' All keys go through the ANSI entry points, so text outside the system code page cannot
 ''' round-trip, and the file is always looked up beside the executable.

@@ -1,5 +1,3 @@
-Imports System.IO.Ports
-Imports Microsoft.Win32
 Imports System.Diagnostics
 
 Partial Public Class frmSetup
