@@ -5,12 +5,6 @@ Imports System.Threading
 Partial Public Class frmSetup
     Inherits System.Windows.Forms.Form
 
-    ' Alternate resource manager in case current culture is not English or neutral
-    ' Whether the path to program to be locked is valid, used to gray out creation of a shortcut
-    ' Whether the arguments path to open the locked program is valid, used to gray out creation of a shortcut
-    ' Timer to reset the mode label when a mouse event hasn't occurred, with many radio buttons on a short window
-    ' Path to CursorLock itself
-
     ''' <summary>
     ''' Builds a shortcut that starts CursorLock with the current command line, named and iconed
     ''' after the program being locked. The path taken from the text box must name an existing file.

@@ -37,11 +37,14 @@ Partial Public Class frmSetup
     Private ResMan As New System.Resources.ResourceManager("MultimonCursorLock.Strings-eng", System.Reflection.Assembly.GetExecutingAssembly)
     ' widget states
     Private IsOpenProgramValid As Boolean = False
+    ' Whether the path to program to be locked is valid, used to gray out creation of a shortcut
     Private IsLockProgramValid As Boolean = False
+    ' Whether the arguments path to open the locked program is valid, used to gray out creation of a shortcut
     Private IsOpenProgramArgsValid As Boolean = False
     Private IsLogValid As Boolean = True
     Private IsShortcutLenExceeded As Boolean = False
     ' others
+    ' Timer to reset the mode label when a mouse event hasn't occurred, with many radio buttons on a short window
     Private TimerFunc As System.Threading.TimerCallback = AddressOf ResetModeLabel
     ''' <summary>
     ''' An Infinite due time and period create the timer stopped. It fires only after Change is
@@ -52,6 +55,7 @@ Partial Public Class frmSetup
     Private SelfTestTimerFunc As System.Threading.TimerCallback = AddressOf QuerySelfTest
     Private SelfTestTimer As System.Threading.Timer = New System.Threading.Timer(SelfTestTimerFunc, Nothing, System.Threading.Timeout.Infinite, System.Threading.Timeout.Infinite)
     Private SelfTestLockProc As Process
+    ' Path to CursorLock itself
     ''' <summary>
     ''' Application.StartupPath has no trailing backslash, so the separator is added here. For
     ''' example, "C:\Tools" becomes "C:\Tools\CursorLock.exe".
