@@ -352,10 +352,7 @@ Partial Public Class frmSetup
         End If
     End Sub
 
-    ''' <summary>
-    ''' Despite the handler name, this is wired to lblDefPollRate and uses the DefPollRate keys.
-    ''' </summary>
-    Private Sub lblPollRate_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblDefPollRate.MouseUp
+    Private Sub lblDefPollRate_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblDefPollRate.MouseUp
         If e.Button = MouseButtons.Right Then
             SetHelp("HelpText_DefPollRate", "HelpTitle_DefPollRate")
         End If
