@@ -12,7 +12,7 @@ Partial Public Class frmSetup
 
 #End Region
 
-#Region "Variables"
+#Region "Types"
 
     ''' <summary>
     ''' Each flag is a distinct single bit, so a combination is built by adding them (see
